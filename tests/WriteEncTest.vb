@@ -6,7 +6,7 @@ Public Class WriteEncTest
 
     <Fact>
     Public Sub WriteEncStoresEncrypted()
-        Dim sIniFileName As String = IO.Path.GetTempFileName()
+        Dim sIniFileName = IO.Path.GetTempFileName()
         IO.File.WriteAllText(sIniFileName, "[Db]
 User=sa
 Pass=old")
@@ -15,8 +15,9 @@ Pass=old")
         Dim oIniData = New IniParser.FileIniDataParser().ReadFile(sIniFileName)
         Assert.Equal("sa", oIniData("Db")("User"))
         Assert.All({oIniData("Db")("Pass"), oIniData("Web")("Key")}, Sub(sValue) Assert.Matches("^[\w+/=]{24,}$", sValue))
-        Dim sMissing As String = sIniFileName & ".none"
+        Dim sMissing = sIniFileName & ".none"
         Assert.Equal("Failed to open ini file: " & sMissing, Run(sMissing, "Db", "Pass", "x").Trim())
         Assert.False(IO.File.Exists(sMissing))
+        IO.File.Delete(sIniFileName)
     End Sub
 End Class
