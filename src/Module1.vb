@@ -26,10 +26,9 @@ Module Module1
 
         Try
             If args.Length > 1 Then
-                Dim sArg As String = args(1)
                 ' Fewer than five arguments after the program path, or another command, does
                 ' nothing.
-                If sArg = "WriteEnc" AndAlso args.Length > 5 Then
+                If args(1) = "WriteEnc" AndAlso args.Length > 5 Then
                     WriteEncriptIniStr(args(2), args(3), args(4), args(5))
                 End If
             End If
